@@ -73,6 +73,7 @@ Public Class Form1
             Select Case result
                 Case DialogResult.Yes
                     Application.Exit()
+                    End
                 Case DialogResult.No
             End Select
             Return False
