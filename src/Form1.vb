@@ -65,6 +65,8 @@ Public Class Form1
             ' there shouldnt be a timeout on this async opperation ...
             Dim bolret As Boolean = oResult.AsyncWaitHandle.WaitOne(Timeout, True)
             'bolret is equal to true if it is connected, else, if it timeout, its false
+            ' on a timeout the socket is closed, so EndConnect ends the attempt at once and throws
+            If Not bolret Then oSocket.Close()
             ' last, we need to end the connection attempt
             oSocket.EndConnect(oResult)
             Return bolret
@@ -77,6 +79,8 @@ Public Class Form1
                 Case DialogResult.No
             End Select
             Return False
+        Finally
+            oSocket.Close()
         End Try
     End Function
 
@@ -89,13 +93,14 @@ Public Class Form1
         End If
         'Dateien kopieren wenn nicht bereits existieren
         Dim VNCPath As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) + "\InstantSupport_2\InstantSupportVNC.exe"
-        ' Files are written only when missing, so files left from an earlier run are reused as
-        ' they are. Ente deletes the folder, so the next start writes fresh copies.
-        If Not System.IO.File.Exists(VNCPath) Then
+        ' Files are written when missing, the server and its plug-in also when they differ from the
+        ' program's own, so that no other file is started. Ente deletes the folder, so the next start
+        ' writes fresh copies.
+        If Not System.IO.File.Exists(VNCPath) OrElse Not IO.File.ReadAllBytes(VNCPath).SequenceEqual(My.Resources.Resource1.InstantSupportVNC) Then
             IO.File.WriteAllBytes(VNCPath, My.Resources.Resource1.InstantSupportVNC)
         End If
         Dim SecurePlugin As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) + "\InstantSupport_2\SecureVNCPlugin.dsm"
-        If Not System.IO.File.Exists(SecurePlugin) Then
+        If Not System.IO.File.Exists(SecurePlugin) OrElse Not IO.File.ReadAllBytes(SecurePlugin).SequenceEqual(My.Resources.Resource1.SecureVNCPlugin) Then
             IO.File.WriteAllBytes(SecurePlugin, My.Resources.Resource1.SecureVNCPlugin)
         End If
         Dim Setting As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) + "\InstantSupport_2\ultravnc.ini"

@@ -30,16 +30,17 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Sub FileCopyUnpacksMissingFilesAndStartsTheServer()
+    Sub FileCopyUnpacksMissingFilesReplacesAnotherServerAndStartsIt()
         Dim form As New InstantSupport.Form1()
         form.Label1.Text = "345678"
         Directory.CreateDirectory(folder)
-        File.WriteAllText(folder + "\SecureVNCPlugin.dsm", "kept")
+        File.WriteAllText(folder + "\InstantSupportVNC.exe", "planted")
+        File.WriteAllText(folder + "\ultravnc.ini", "kept")
         Try
             Run(form, "FileCopy")
             Assert.Equal(Resource1.InstantSupportVNC, File.ReadAllBytes(folder + "\InstantSupportVNC.exe"))
-            Assert.Equal(Resource1.ultravnc, File.ReadAllText(folder + "\ultravnc.ini"))
-            Assert.Equal("kept", File.ReadAllText(folder + "\SecureVNCPlugin.dsm"))
+            Assert.Equal(Resource1.SecureVNCPlugin, File.ReadAllBytes(folder + "\SecureVNCPlugin.dsm"))
+            Assert.Equal("kept", File.ReadAllText(folder + "\ultravnc.ini"))
             Assert.NotNull(Server("345678"))
         Finally
             For Each p In Process.GetProcessesByName("InstantSupportVNC")
