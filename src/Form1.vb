@@ -27,8 +27,8 @@ Public Class Form1
                 Case DialogResult.No
             End Select
         Next
-        Dim myProcesse2() As Process = Process.GetProcessesByName("WinVNC")
-        For Each p As Process In myProcesse2
+        Dim winVncProcesses() As Process = Process.GetProcessesByName("WinVNC")
+        For Each p As Process In winVncProcesses
             Dim result = MessageBox.Show(message, title, MessageBoxButtons.YesNo)
             Select Case result
                 Case DialogResult.Yes
